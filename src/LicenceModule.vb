@@ -243,9 +243,11 @@ Module LicenceModule
 
             'Check the validity of the key
             If UBound(codePart) < 3 Then
+                licError = "Key Syntax Error !"
                 Exit Function
             End If
             If StrComp(codePart(0), "SNRG") <> 0 Then
+                licError = "Key Prefix Error !"
                 Exit Function
             End If
             'Check the Code Checksum

@@ -138,7 +138,8 @@ Public Class SettingsForm
             ' OkCancel (1) plus AbortRetryIgnore (2) gives 3, the Yes/No/Cancel buttons, which is
             ' why Yes and Cancel are tested. No closes without saving.
             mdr = MsgBox(mst, MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore, NGApp.Name)
-            If mdr = MsgBoxResult.Cancel Then Exit Sub
+            ' btnCancel's DialogResult would close the dialog: Cancel keeps it open.
+            If mdr = MsgBoxResult.Cancel Then Me.DialogResult = DialogResult.None : Exit Sub
             If mdr = MsgBoxResult.Yes Then If setChanges() Then WriteSettings()
         End If
 
