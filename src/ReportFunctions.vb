@@ -1,5 +1,3 @@
-Imports System.IO
-
 Module ReportFunctions
 
     'Application state (settings, licence, files and folders)
