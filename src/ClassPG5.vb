@@ -19,10 +19,10 @@ Public Class ClassPG5
             Dim versBug As String
             versMain = arrVersion(0).Substring(arrVersion(0).Length - 1)
             versFix = arrVersion(1)
-            versBug = arrVersion(2)
+            versBug = If(arrVersion.Length > 2, arrVersion(2), "0")
             Version = versMain & "." & versFix & "." & versBug
             VersionInt = CType(Val(Version.Replace(".", "")), Integer)
-            versMain = getMainVersion()
+            MainVers = getMainVersion()
             Return True
         Catch ex As Exception
             Return False

@@ -325,6 +325,7 @@ Public Class NG_Task
             ' Apart from New, this is the only place in the class that changes _ID; outside code
             ' sees it through the read-only ID.
             _ID = iNewID
+            setNewID = True
         Catch ex As Exception
             setNewID = False
         End Try

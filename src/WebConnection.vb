@@ -105,8 +105,8 @@ Friend Class WebConnection
                 rValue = "sample-server.example:1020"
             End If
             If sOrig.Contains("//") Then
-                arrHost = sOrig.Split("/")
-                rValue = arrHost(arrHost.Length - 1)
+                arrHost = sOrig.Substring(sOrig.IndexOf("//") + 2).Split("/")
+                rValue = arrHost(0)
             End If
             Return rValue
         Catch ex As Exception

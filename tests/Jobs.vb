@@ -138,6 +138,9 @@ Public Class Jobs
         File.Copy(GetType(NG_Task).Assembly.Location, Path.Combine(pg5Dir, "Spm52.exe"))
         File.WriteAllLines(Path.Combine(pg5Dir, "PG5Global.ini"), {"[Global]", "AppsDir=" & pg5Dir})
         File.WriteAllLines(Path.Combine(pg5Dir, "User.key"), {"[User]", "UserName=PG5 User"})
+        Dim pg5 As New ClassPG5
+        Assert.True(pg5.setFileVersion(Path.Combine(pg5Dir, "Spm52.exe")))
+        Assert.Equal(10, pg5.MainVers)
         Environment.SetEnvironmentVariable("PUBLIC", Path.Combine(NGApp.DocSetDir, "Public"))
         Try
             Using d As New Dialogs(Dialogs.Press("OK"), Dialogs.Press("OK", "Freeware"), Dialogs.Press("OK"))
@@ -191,7 +194,9 @@ Public Class Jobs
         Assert.Equal(Path.Combine(NGApp.TemplateDir, "EnergyManager{$d}.xls"), task.OutFileTemplateBase)
         task.Connection.Host = "http://reports.example:1020"
         Assert.Equal("reports.example:1020", task.Connection.Host)
-        task.setNewID(7)
+        task.Connection.Host = "http://reports.example:1020/energy/"
+        Assert.Equal("reports.example:1020", task.Connection.Host)
+        Assert.True(task.setNewID(7))
         Assert.Equal(7, task.ID)
     End Sub
 
