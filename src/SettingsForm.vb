@@ -135,9 +135,8 @@ Public Class SettingsForm
 
             readLangugeText("WinDialog", "set_change", mst)
 
-            ' OkCancel (1) plus AbortRetryIgnore (2) gives 3, the Yes/No/Cancel buttons, which is
-            ' why Yes and Cancel are tested. No closes without saving.
-            mdr = MsgBox(mst, MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore, NGApp.Name)
+            ' No closes without saving.
+            mdr = MsgBox(mst, MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, NGApp.Name)
             ' btnCancel's DialogResult would close the dialog: Cancel keeps it open.
             If mdr = MsgBoxResult.Cancel Then Me.DialogResult = DialogResult.None : Exit Sub
             If mdr = MsgBoxResult.Yes Then If setChanges() Then WriteSettings()
