@@ -96,11 +96,10 @@ Friend Class WebConnection
     End Sub
 
     Private Function StripHost(ByVal sOrig As String) As String
-        Dim s1 As String, rValue As String
+        Dim rValue As String
         Dim arrHost() As String
         Try
-            s1 = sOrig
-            rValue = s1
+            rValue = sOrig
             If sOrig.Length = 0 Then
                 rValue = "sample-server.example:1020"
             End If
