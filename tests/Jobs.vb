@@ -1,7 +1,8 @@
 Imports VallaVio.ReportFunctions
 
 ''' <summary>
-''' One test a job of JOBS.md, through the main window as the start opens it.
+''' One test for each thing the README lists under "What it does", through the main window as
+''' the start opens it.
 ''' </summary>
 Public Class Jobs
 
